@@ -741,7 +741,6 @@ Exit_Try:
         Dim fNames() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
         Dim ret As FileAttributes
-        ret = IO.File.GetAttributes("C:\")
 
         Dim strWork As String = "ファイルは設定できません."
         Dim i As Integer = 0
@@ -1494,7 +1493,7 @@ Exit_Try:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function NPGCreateTrigger() As basComm.eRetCode
-        Dim pRetCode As basComm.eRetCode = basComm.eRetCode.ok
+        Dim pRetCode As basComm.eRetCode = basComm.eRetCode.failed
 
         '#### ローカル宣言
         Dim strMsg As String = ""
@@ -1624,10 +1623,11 @@ Exit_Try:
                 ' メインテーブルのフィールド名(DBのカラムではない)を命令に積む
                 For k = 0 To listFields.Count - 1
                     infField = listFields(k)
-                    ' A size follows the type name. There is none when all three values are zero.
-                    ' With no character length, numeric precision and scale are used: precision 10
-                    ' and scale 2 give "numeric (10,2)", and scale 0 gives "(10)". Otherwise the
-                    ' character length is used: 50 gives "varchar (50)".
+                    ' A size follows the type name. There is none when all three values are zero,
+                    ' nor for a type other than numeric without a character length (int4, float8).
+                    ' For numeric, precision and scale are used: precision 10 and scale 2 give
+                    ' "numeric (10,2)", and scale 0 gives "(10)". Otherwise the character length is
+                    ' used: 50 gives "varchar (50)".
                     strWork = strHead5 & ", " & infField.strFieldNm.Trim & " " & infField.strUdtName.Trim
 
                     ' ########## 固定長枠の指定方法 ##########
@@ -1635,6 +1635,9 @@ Exit_Try:
                     If (infField.intCharacterLength = 0) And (infField.intNumericPrecision = 0) And (infField.intNumericScale = 0) Then
                         'NoAction
                         ' #### integer,bigint
+                    ElseIf infField.intCharacterLength = 0 And infField.strUdtName.Trim <> "numeric" Then
+                        'NoAction
+                        ' #### numeric
                     ElseIf infField.intCharacterLength = 0 Then
                         'intNumericScale
                         If infField.intNumericScale = 0 Then
@@ -1668,13 +1671,13 @@ Exit_Try:
                 listTrogger.Add("DECLARE")
                 listTrogger.Add(strHead5 & strTrgFncName & "_id bigint;")
                 listTrogger.Add("BEGIN")
-                ' The first mode opens IF TG_OP = '<mode>' and the next becomes ELSE. With UPDATE
-                ' and DELETE checked, updates log 'UPDATE' and every other firing logs 'DELETE'.
+                ' The first mode opens IF TG_OP = '<mode>' and each later one ELSIF TG_OP = '<mode>',
+                ' so every firing is logged under its own operation.
                 For k = 0 To listMode.Count - 1
                     If k = 0 Then
                         listTrogger.Add(strHead5 & "IF (TG_OP = '" & listMode(k) & "') THEN")
                     Else
-                        listTrogger.Add(strHead5 & "ELSE")
+                        listTrogger.Add(strHead5 & "ELSIF (TG_OP = '" & listMode(k) & "') THEN")
                     End If
                     listTrogger.Add(strHead7 & "INSERT INTO " & strLogTblName & " (")
 

@@ -1,0 +1,87 @@
+Imports System.IO
+
+''' <summary>J1 start, J4 clear, J7 move tables, J14 close.</summary>
+Public Class FormTests
+
+    <Fact>
+    Public Sub J1_StartOpensTheWindowWithTheTablePanelDisabled()
+        Dim f As frmMain = ShowForm()
+        Assert.Equal(691, f.Width)
+        Assert.Equal(513, f.Height)
+        Assert.Equal("PostgreSQL Table Trigger ver : " & basComm.pGetAppVersion(True), f.Text)
+        Assert.False(f.panTables.Enabled)
+        Assert.True(f.panPostgreSQL.Enabled)
+        Assert.False(f.lstDbListPostgreSQL.Visible)
+        f.cmdPostgreSQLOpenDBlist.PerformClick()
+        Assert.True(f.lstDbListPostgreSQL.Visible)
+        f.cmdPostgreSQLOpenDBlist.PerformClick()
+        Assert.False(f.lstDbListPostgreSQL.Visible)
+        Discard(f)
+    End Sub
+
+    <Fact>
+    Public Sub J4_ClearEmptiesTheFieldsAndSetsPort5432()
+        Dim f As frmMain = ShowForm()
+        f.txtNpgSQLHostName.Text = "10.0.0.1"
+        f.txtNpgSQLPort.Text = "6000"
+        f.txtNpgSQLUserName.Text = "u"
+        f.txtNpgSQLPassword.Text = "p"
+        f.txtNpgSQLDbName.Text = "d"
+        f.cmdPostgreSQLClear.PerformClick()
+        Assert.Equal({"", "5432", "", "", ""}, {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text,
+                     f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text})
+        Discard(f)
+    End Sub
+
+    <Fact>
+    Public Sub J7_MoveButtonsMoveSelectedAndAllTablesBothWays()
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        Dim intAll As Integer = f.lstTables.Items.Count
+
+        f.lstTables.SelectedIndex = Items(f.lstTables).IndexOf("ORDERS")
+        f.cmdAdd1.PerformClick()
+        Assert.Equal({"ORDERS"}, Items(f.lstCreate))
+        Assert.DoesNotContain("ORDERS", Items(f.lstTables))
+
+        f.lstCreate.SelectedIndex = 0
+        f.cmdDel1.PerformClick()
+        Assert.Empty(f.lstCreate.Items)
+        Assert.Equal(intAll, f.lstTables.Items.Count)
+
+        f.cmdAddAll.PerformClick()
+        Assert.Empty(f.lstTables.Items)
+        Assert.Equal(intAll, f.lstCreate.Items.Count)
+
+        f.cmdDelAll.PerformClick()
+        Assert.Empty(f.lstCreate.Items)
+        Assert.Equal(Items(f.lstTables).OrderBy(Function(s) s, StringComparer.Ordinal), Items(f.lstTables))
+        Discard(f)
+    End Sub
+
+    <Fact>
+    Public Sub J14_CloseSavesWhatTheNextStartAndConnectRestore()
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        f.txtTriggerName.Text = "hist_"
+        f.Location = New Point(40, 30)
+        f.cmdClose.PerformClick()
+        Application.DoEvents()
+
+        Dim strLog As String = Directory.GetFiles(basCommForm.pGetFolderLog(), "log*.txt").OrderBy(Function(s) s).Last
+        Assert.Contains("PostgreSQL.に接続しました.", File.ReadAllText(strLog, Text.Encoding.GetEncoding("Shift-JIS")))
+
+        f = ShowForm()
+        Assert.Equal(New Point(40, 30), f.Location)
+        Assert.Equal({Host, Port, User, Password, DbName}, {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text,
+                     f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text})
+        Assert.Contains(Host, Items(f.lstDbListPostgreSQL))
+        f.txtTriggerName.Text = ""
+        Connect(f)
+        Assert.Equal("hist_", f.txtTriggerName.Text)
+        Discard(f)
+    End Sub
+
+End Class

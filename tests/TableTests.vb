@@ -1,0 +1,73 @@
+Imports System.IO
+
+''' <summary>J5 table list, J6 hidden-table file, J12 check triggers.</summary>
+Public Class TableTests
+
+    <Fact>
+    Public Sub J5_TableListTagsTriggersAndAppliesTheFilterAndHiddenPrefixes()
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        File.Delete(HiddenFile())
+        f.cmdTableList.PerformClick()
+        Assert.Equal({"BROKEN", "ITEMS", "LOG_BROKEN", "LOG_TAGGED", "ORDERS", "PARENT_T", "SALES", "TAGGED", "TMP_WORK"},
+                     Items(f.lstTables))
+        Assert.Equal({"BROKEN", "TAGGED"}, f.lstTables.Items.Cast(Of String).Where(Function(s) s.EndsWith(vbTab & "@@TRIGGER@@")).
+                     Select(Function(s) s.Split(ChrW(9))(0).Trim))
+        Assert.Equal("2", f.lblCountTrigger.Text)
+
+        f.txtHeader.Text = "ag"
+        f.cmdTableList.PerformClick()
+        Assert.Equal({"LOG_TAGGED", "TAGGED"}, Items(f.lstTables))
+        Raise(f.lblDisp, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal("", f.txtHeader.Text)
+
+        File.WriteAllLines(HiddenFile(), {"# comment", "tmp", "Log_"})
+        f.cmdTableList.PerformClick()
+        Assert.Equal({"BROKEN", "ITEMS", "ORDERS", "PARENT_T", "SALES", "TAGGED"}, Items(f.lstTables))
+        f.chkHiddenNo.Checked = True
+        f.cmdTableList.PerformClick()
+        Assert.Equal(9, f.lstTables.Items.Count)
+        Discard(f)
+    End Sub
+
+    <Fact>
+    Public Sub J6_HiddenTableFileIsWrittenWithItsNotesAndOpenedInTheEditor()
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        File.Delete(HiddenFile())
+        ClearOpened()
+        f.cmdHidden.PerformClick()
+        Assert.Contains("# 前方一致となります", File.ReadAllText(HiddenFile(), Text.Encoding.GetEncoding("Shift-JIS")))
+        Assert.Equal({HiddenFile()}, Opened("notepad.exe", 1))
+        Discard(f)
+    End Sub
+
+    <Fact>
+    Public Sub J12_CheckReportsMismatchedLogTablesAndMovesThemToTheCreationList()
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        Using d As New Dialogs
+            f.cmdCheckTrigger.PerformClick()
+            Assert.Equal({"確認"}, d.Captions)
+        End Using
+        Dim strCheck As String = String.Join(vbLf, f.lstCheckTrg.Items.Cast(Of String))
+        Assert.Contains("[ERROR] : メイン⇒ログに.nameがない.", strCheck)
+        Assert.Contains("[ERROR] : ログ⇒メインに.extraがない.", strCheck)
+        Assert.Contains("[ERROR] : 2 件のエラーがありました.", strCheck)
+        Assert.Contains("一致していました.", strCheck)
+        Assert.True(f.lstCheckTrg.Visible)
+        Assert.Equal({"BROKEN"}, Items(f.lstCreate))
+        Assert.DoesNotContain("BROKEN", Items(f.lstTables))
+        f.cmdCloseLog.PerformClick()
+        Assert.False(f.lstCheckTrg.Visible)
+        Discard(f)
+    End Sub
+
+    Private Function HiddenFile() As String
+        Return Path.Combine(basCommForm.pGetFolderSetting(), "hidden_" & Host.Replace(".", "-") & "_" & DbName & ".txt")
+    End Function
+
+End Class
