@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Installs what is missing, builds, starts the local PostgreSQL and runs all the tests under Xvfb,
-# in a new empty home folder (with a Desktop) and a new empty test database.
+# in a new empty home folder (with a Desktop), with the program's data folders beside the test build
+# emptied and a new empty test database.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 bash scripts/setup.sh

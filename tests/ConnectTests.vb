@@ -3,9 +3,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub J2_GoodValuesConnectListTheTablesAndLockThePanel()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         Assert.Contains("PostgreSQL.に接続しました.", LogText(f))
         Assert.True(f.panTables.Enabled)
         Assert.False(f.panPostgreSQL.Enabled)
@@ -64,9 +62,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub J3_DoubleClickOnASavedEntryFillsTheFieldsAndConnects()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         f.cmdDisConnect.PerformClick()
         f.cmdPostgreSQLClear.PerformClick()
         f.cmdPostgreSQLOpenDBlist.PerformClick()
@@ -81,9 +77,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub J13_DisconnectEmptiesTheListsAndUnlocksTheConnectionPanel()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         f.lstTables.SelectedIndex = 0
         f.cmdAdd1.PerformClick()
         f.cmdDisConnect.PerformClick()

@@ -35,9 +35,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub J7_MoveButtonsMoveSelectedAndAllTablesBothWays()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         Dim intAll As Integer = f.lstTables.Items.Count
 
         f.lstTables.SelectedIndex = Items(f.lstTables).IndexOf("ORDERS")
@@ -62,9 +60,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub J14_CloseSavesWhatTheNextStartAndConnectRestore()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         f.txtTriggerName.Text = "hist_"
         f.Location = New Point(40, 30)
         f.cmdClose.PerformClick()

@@ -5,9 +5,7 @@ Public Class TableTests
 
     <Fact>
     Public Sub J5_TableListTagsTriggersAndAppliesTheFilterAndHiddenPrefixes()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         File.Delete(HiddenFile())
         f.cmdTableList.PerformClick()
         Assert.Equal({"BROKEN", "ITEMS", "LOG_BROKEN", "LOG_TAGGED", "ORDERS", "PARENT_T", "SALES", "TAGGED", "TMP_WORK"},
@@ -33,9 +31,7 @@ Public Class TableTests
 
     <Fact>
     Public Sub J6_HiddenTableFileIsWrittenWithItsNotesAndOpenedInTheEditor()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         File.Delete(HiddenFile())
         ClearOpened()
         f.cmdHidden.PerformClick()
@@ -46,9 +42,7 @@ Public Class TableTests
 
     <Fact>
     Public Sub J12_CheckReportsMismatchedLogTablesAndMovesThemToTheCreationList()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         Using d As New Dialogs
             f.cmdCheckTrigger.PerformClick()
             Assert.Equal({"確認"}, d.Captions)

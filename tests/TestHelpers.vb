@@ -59,6 +59,14 @@ Module TestHelpers
         Return f
     End Function
 
+    ''' <summary>Empties the test database, shows the form and connects.</summary>
+    Public Function ShowConnected() As frmMain
+        ResetDb()
+        Dim f As frmMain = ShowForm()
+        Connect(f)
+        Return f
+    End Function
+
     ''' <summary>Types the connection fields and clicks 接続.</summary>
     Public Sub Connect(f As frmMain, Optional strPassword As String = Nothing, Optional strPort As String = Nothing)
         f.txtNpgSQLHostName.Text = Host

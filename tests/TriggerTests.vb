@@ -5,9 +5,7 @@ Public Class TriggerTests
 
     <Fact>
     Public Sub J8_CreateRefusesAMissingNameModeOrTable()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         ' Each case: the name emptied or the list or modes cleared, and the control that gets the focus
         ' (none for the modes: the focus goes to chkINSERT, which the designer disables).
         Dim cases = {(f.txtFuncName, f.txtFuncName), (f.txtTriggerName, f.txtTriggerName), (f.txtLogName, f.txtLogName),
@@ -44,9 +42,7 @@ Public Class TriggerTests
 
     <Fact>
     Public Sub J8_ScriptCreatesLogTablesAndTriggersThatKeepTheOldRows()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         f.chkINSERT.Checked = True
         f.chkUPDATE.Checked = True
         f.chkDELETE.Checked = True
@@ -77,9 +73,7 @@ Public Class TriggerTests
 
     <Fact>
     Public Sub J9_HistoryOpensTheConnectionsTriggerFolder()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         ClearOpened()
         f.cmdOpenTriggerFolder.PerformClick()
         Assert.Equal({HistoryFolder()}, Opened("explorer.exe", 1))
@@ -88,9 +82,7 @@ Public Class TriggerTests
 
     <Fact>
     Public Sub J10_OpenShowsTheOutputFolderOrTheDesktopWhenItIsMissing()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         ClearOpened()
         Dim strFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "dorneRo-out")).FullName
         f.txtFolderPut.Text = strFolder
@@ -103,9 +95,7 @@ Public Class TriggerTests
 
     <Fact>
     Public Sub J11_DroppingOneFolderSetsTheBoxAndFilesOrSeveralItemsAreRefused()
-        ResetDb()
-        Dim f As frmMain = ShowForm()
-        Connect(f)
+        Dim f As frmMain = ShowConnected()
         Dim strFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drop-here")).FullName
         Dim strFile As String = Path.Combine(strFolder, "a.txt")
         File.WriteAllText(strFile, "")
