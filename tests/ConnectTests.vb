@@ -68,8 +68,7 @@ Public Class ConnectTests
         f.cmdPostgreSQLOpenDBlist.PerformClick()
         f.lstDbListPostgreSQL.SelectedIndex = Items(f.lstDbListPostgreSQL).IndexOf(Host)
         Raise(f.lstDbListPostgreSQL, "OnDoubleClick", EventArgs.Empty)
-        Assert.Equal({Host, Port, User, Password, DbName}, {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text,
-                     f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text})
+        Assert.Equal({Host, Port, User, Password, DbName}, Fields(f))
         Assert.False(f.lstDbListPostgreSQL.Visible)
         Assert.True(f.panTables.Enabled)
         Discard(f)

@@ -28,8 +28,7 @@ Public Class FormTests
         f.txtNpgSQLPassword.Text = "p"
         f.txtNpgSQLDbName.Text = "d"
         f.cmdPostgreSQLClear.PerformClick()
-        Assert.Equal({"", "5432", "", "", ""}, {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text,
-                     f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text})
+        Assert.Equal({"", "5432", "", "", ""}, Fields(f))
         Discard(f)
     End Sub
 
@@ -71,8 +70,7 @@ Public Class FormTests
 
         f = ShowForm()
         Assert.Equal(New Point(40, 30), f.Location)
-        Assert.Equal({Host, Port, User, Password, DbName}, {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text,
-                     f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text})
+        Assert.Equal({Host, Port, User, Password, DbName}, Fields(f))
         Assert.Contains(Host, Items(f.lstDbListPostgreSQL))
         f.txtTriggerName.Text = ""
         Connect(f)

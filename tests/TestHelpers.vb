@@ -83,6 +83,11 @@ Module TestHelpers
         f.Dispose()
     End Sub
 
+    ''' <summary>The five connection fields: host, port, user, password, database.</summary>
+    Public Function Fields(f As frmMain) As String()
+        Return {f.txtNpgSQLHostName.Text, f.txtNpgSQLPort.Text, f.txtNpgSQLUserName.Text, f.txtNpgSQLPassword.Text, f.txtNpgSQLDbName.Text}
+    End Function
+
     Public Function Items(lst As ListBox) As List(Of String)
         Return lst.Items.Cast(Of String).Select(Function(s) s.Split(ChrW(9))(0).Trim).ToList
     End Function
