@@ -1528,10 +1528,10 @@ Exit_Try:
         Dim strLogTblName As String = ""
         Dim intError As Integer = 0
 
-        Dim strPutFolder As String = basFile.pGetPath2DeskTop()
+        Dim strPutFolder As String = txtFolderPut.Text.Trim
         Dim strFileName As String = "sqlTrigger"
         ' History copy name, for example sqlTrigger_ followed by yyyyMMddHHmmss and .txt. The
-        ' desktop copy always keeps the fixed name sqlTrigger.txt and is overwritten each time.
+        ' script in the output folder always keeps the fixed name sqlTrigger.txt and is overwritten each time.
         Dim strFileNameTS As String = "sqlTrigger_" & Now.ToString("yyyyMMddHHmmss")
         Dim strPathFile As String = basFile.pAdd_PathFileNet(strPutFolder, strFileName & ".txt")
         Dim strPathFileLog As String = basFile.pAdd_PathFileNet(GetFolderNameToTrigger(), strFileNameTS & ".txt")
@@ -1725,7 +1725,7 @@ Exit_Try:
 
             ' ##### ファイルの書き込み
             ofs = New StreamWriter(strPathFile, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
-            ' The desktop file is rewritten each time with append off. It starts with the table
+            ' The script in the output folder is rewritten each time with append off. It starts with the table
             ' count and names, then the statements.
             ofs.WriteLine("-- ----#----#----#----#----#----#----#----#----#----#")
             ofs.WriteLine("-- 作成対象テーブル数 : " & listTable.Count.ToString)

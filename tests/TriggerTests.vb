@@ -48,16 +48,20 @@ Public Class TriggerTests
         f.chkDELETE.Checked = True
         f.lstTables.SelectedIndex = Items(f.lstTables).IndexOf("ORDERS")
         f.cmdAdd1.PerformClick()
-        ClearDesktop()
+        ' The script goes to the output folder in the box, not the desktop.
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "dorneRo-put")
+        If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
+        f.txtFolderPut.Text = Directory.CreateDirectory(strFolder).FullName
+        Dim strScript As String = Path.Combine(strFolder, "sqlTrigger.txt")
         Using d As New Dialogs
             f.cmdCreate.PerformClick()
             Assert.Equal({"確認"}, d.Captions)
         End Using
         Dim strCopies = Directory.GetFiles(HistoryFolder(), "sqlTrigger_*.txt").OrderBy(Function(s) s)
-        Assert.Equal(File.ReadAllBytes(DesktopScript()), File.ReadAllBytes(strCopies.Last))
+        Assert.Equal(File.ReadAllBytes(strScript), File.ReadAllBytes(strCopies.Last))
 
         Dim psql As New ProcessStartInfo("psql", String.Format("-h {0} -p {1} -U {2} -d {3} -v ON_ERROR_STOP=1 -f ""{4}""",
-                                          Host, Port, User, DbName, DesktopScript())) With {.UseShellExecute = False}
+                                          Host, Port, User, DbName, strScript)) With {.UseShellExecute = False}
         psql.EnvironmentVariables("PGPASSWORD") = Password
         psql.EnvironmentVariables("PGCLIENTENCODING") = "SJIS"
         Dim p As Process = Process.Start(psql)
