@@ -1531,7 +1531,8 @@ Exit_Try:
         Dim strPutFolder As String = txtFolderPut.Text.Trim
         Dim strFileName As String = "sqlTrigger"
         ' History copy name, for example sqlTrigger_ followed by yyyyMMddHHmmss and .txt. The
-        ' script in the output folder always keeps the fixed name sqlTrigger.txt and is overwritten each time.
+        ' script in the output folder always keeps the fixed name sqlTrigger.txt and is
+        ' overwritten each time.
         Dim strFileNameTS As String = "sqlTrigger_" & Now.ToString("yyyyMMddHHmmss")
         Dim strPathFile As String = basFile.pAdd_PathFileNet(strPutFolder, strFileName & ".txt")
         Dim strPathFileLog As String = basFile.pAdd_PathFileNet(GetFolderNameToTrigger(), strFileNameTS & ".txt")
@@ -1725,8 +1726,8 @@ Exit_Try:
 
             ' ##### ファイルの書き込み
             ofs = New StreamWriter(strPathFile, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
-            ' The script in the output folder is rewritten each time with append off. It starts with the table
-            ' count and names, then the statements.
+            ' The script in the output folder is rewritten each time with append off. It starts
+            ' with the table count and names, then the statements.
             ofs.WriteLine("-- ----#----#----#----#----#----#----#----#----#----#")
             ofs.WriteLine("-- 作成対象テーブル数 : " & listTable.Count.ToString)
             For j = 0 To listTable.Count - 1
