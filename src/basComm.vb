@@ -96,6 +96,26 @@ Module basComm
         Return Date.TryParseExact(strValue, New String() {"yyyy/MM/dd", "yyyy/M/d"}, CultureInfo.InvariantCulture, DateTimeStyles.None, datWk)
     End Function
 
+    ''' <summary>
+    ''' パスワードを暗号化する (DPAPI, 現在のユーザー). The result is Base64 text for a settings
+    ''' file.
+    ''' </summary>
+    Public Function pProtectString(ByVal strValue As String) As String
+        Return Convert.ToBase64String(Security.Cryptography.ProtectedData.Protect(Encoding.UTF8.GetBytes(strValue), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>
+    ''' pProtectString の復号. Text it cannot decrypt, such as a password saved in plain text before,
+    ''' is returned as it is.
+    ''' </summary>
+    Public Function pUnprotectString(ByVal strValue As String) As String
+        Try
+            Return Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(strValue), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            Return strValue
+        End Try
+    End Function
+
     ''' <summary>テキストファイルをメモ帳で開く</summary>
     Public Sub pOpenTextFile(ByVal strPathFile As String)
         Diagnostics.Process.Start("notepad.exe", """" & strPathFile & """")

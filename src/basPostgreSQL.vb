@@ -675,6 +675,8 @@ Module basPostgreSQL
                 Next
             End If
 
+            pPostgreSQLCheckTrigger = eRetCode.ok
+
         Catch ex As Exception
 
             strWk = "pPostgreSQLCheckTrigger.でエラーがありました." & vbCrLf &

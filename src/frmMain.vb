@@ -825,6 +825,7 @@ Exit_Try:
         '### ファイル名
         Dim strPathFileName As String = basFile.pGetPath2GalratecAppSettingExeRoute()
         Dim strWork As String = ""
+        Dim strWk() As String = Nothing
         Dim intPos As Integer = 0
         strFileName = basFile.pAdd_PathFileNet(strPathFileName, Me.Name & ".DbListPostgreSQL.ini")
 
@@ -856,7 +857,10 @@ Exit_Try:
                             Case strWork.Length = 0
                                 'NoAction
                             Case Else
-                                lstDbListPostgreSQL.Items.Add(strWork)
+                                ' The third field, the password, is saved encrypted.
+                                strWk = strWork.Split(vbTab)
+                                If strWk.Length = 5 Then strWk(2) = mSPACE100 & basComm.pUnprotectString(strWk(2).Trim)
+                                lstDbListPostgreSQL.Items.Add(String.Join(vbTab, strWk))
                         End Select
                     Loop Until strWork Is Nothing
 
@@ -885,7 +889,9 @@ Exit_Try:
                 objWrite.WriteLine("")
 
                 For intPos = 0 To lstDbListPostgreSQL.Items.Count - 1
-                    objWrite.WriteLine(lstDbListPostgreSQL.Items(intPos))
+                    strWk = CStr(lstDbListPostgreSQL.Items(intPos)).Split(vbTab)
+                    If strWk.Length = 5 Then strWk(2) = mSPACE100 & basComm.pProtectString(strWk(2).Trim)
+                    objWrite.WriteLine(String.Join(vbTab, strWk))
                 Next
 
             Catch ex As Exception
@@ -954,7 +960,7 @@ Exit_Try:
                                     Case "HOST_NAME:" : txtNpgSQLHostName.Text = strValue
                                     Case "PORT:" : txtNpgSQLPort.Text = dblValue.ToString()
                                     Case "USER_NAME:" : txtNpgSQLUserName.Text = strValue
-                                    Case "PASSWORD:" : txtNpgSQLPassword.Text = strValue
+                                    Case "PASSWORD:" : txtNpgSQLPassword.Text = basComm.pUnprotectString(strValue)
                                     Case "DB_NAME:" : txtNpgSQLDbName.Text = strValue
                                     Case Else
                                         'NoAction
@@ -991,7 +997,8 @@ Exit_Try:
                 objWrite.WriteLine("HOST_NAME:" & txtNpgSQLHostName.Text.Trim)
                 objWrite.WriteLine("PORT:" & txtNpgSQLPort.Text.Trim)
                 objWrite.WriteLine("USER_NAME:" & txtNpgSQLUserName.Text.Trim)
-                objWrite.WriteLine("PASSWORD:" & txtNpgSQLPassword.Text.Trim)
+                ' The password is saved encrypted for the current user.
+                objWrite.WriteLine("PASSWORD:" & basComm.pProtectString(txtNpgSQLPassword.Text.Trim))
                 objWrite.WriteLine("DB_NAME:" & txtNpgSQLDbName.Text.Trim)
 
                 objWrite.Close()
@@ -1469,6 +1476,7 @@ Exit_Try:
 LOOP_NEXT:
             End While
             objReader.Close() 'Reader閉じる
+            pRetCode = basComm.eRetCode.ok
         Catch ex As Exception
             strMsg = "NPGGetTableList.でエラーがありました."
             strMsg = strMsg & vbCr & vbLf & " " & ex.Message
@@ -1717,7 +1725,7 @@ Exit_Try:
                 If listMode.Count = 0 Then
                     strWork = strWork & " " & listMode(0)
                 Else
-                    strWork = strWork & " UPDATE OR DELETE ON " & strTable
+                    strWork = strWork & " " & String.Join(" OR ", listMode) & " ON " & strTable
                 End If
                 listTrogger.Add(strWork)
                 listTrogger.Add("FOR EACH ROW EXECUTE PROCEDURE " & strTrgFncName & "();")

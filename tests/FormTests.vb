@@ -68,12 +68,21 @@ Public Class FormTests
         Dim strLog As String = Directory.GetFiles(basCommForm.pGetFolderLog(), "log*.txt").OrderBy(Function(s) s).Last
         Assert.Contains("PostgreSQL.に接続しました.", File.ReadAllText(strLog, Text.Encoding.GetEncoding("Shift-JIS")))
 
+        ' The password is saved encrypted, in the common settings and in the connection list.
+        Dim strFolder As String = basFile.pGetPath2GalratecAppSettingExeRoute()
+        Assert.DoesNotContain("PASSWORD:" & Password, File.ReadAllLines(Path.Combine(strFolder, "dorneRo_frmMain_Setting.ini")))
+        Assert.DoesNotContain(Password, File.ReadAllLines(Path.Combine(strFolder, "frmMain.DbListPostgreSQL.ini")).Select(Function(s) s.Split(ChrW(9)).Skip(2).FirstOrDefault?.Trim))
+
         f = ShowForm()
         Assert.Equal(New Point(40, 30), f.Location)
         Assert.Equal({Host, Port, User, Password, DbName}, Fields(f))
-        Assert.Contains(Host, Items(f.lstDbListPostgreSQL))
         f.txtTriggerName.Text = ""
-        Connect(f)
+        f.cmdPostgreSQLClear.PerformClick()
+        f.lstDbListPostgreSQL.SelectedIndex = Items(f.lstDbListPostgreSQL).IndexOf(Host)
+        Using d As New Dialogs
+            Raise(f.lstDbListPostgreSQL, "OnDoubleClick", EventArgs.Empty)
+        End Using
+        Assert.Equal({Host, Port, User, Password, DbName}, Fields(f))
         Assert.Equal("hist_", f.txtTriggerName.Text)
         Discard(f)
     End Sub

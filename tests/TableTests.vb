@@ -52,6 +52,8 @@ Public Class TableTests
         Assert.Contains("[ERROR] : ログ⇒メインに.extraがない.", strCheck)
         Assert.Contains("[ERROR] : 2 件のエラーがありました.", strCheck)
         Assert.Contains("一致していました.", strCheck)
+        ' A check that runs to the end reports success.
+        Assert.Equal(basComm.eRetCode.ok, basComm.pRetVal)
         Assert.True(f.lstCheckTrg.Visible)
         Assert.Equal({"BROKEN"}, Items(f.lstCreate))
         Assert.DoesNotContain("BROKEN", Items(f.lstTables))

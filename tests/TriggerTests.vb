@@ -70,8 +70,9 @@ Public Class TriggerTests
 
         Sql("INSERT INTO orders VALUES (1, 10.25, 'a', 'first'), (2, 3, 'b', 'second');
              UPDATE orders SET amount = 11, memo = 'changed' WHERE id = 1; DELETE FROM orders WHERE id = 2;")
-        Assert.Equal("UPDATE 1 10.25 a first|DELETE 2 3.00 b second", Sql("SELECT string_agg(concat_ws(' ', tg_mode, id, amount, note, memo), '|' ORDER BY log_ymd, id) FROM log_orders"))
-        Assert.Equal(2L, Sql("SELECT count(*) FROM information_schema.triggers WHERE event_object_table = 'orders'"))
+        ' An insert has no old row, so its log row holds the time and the mode alone.
+        Assert.Equal("UPDATE 1 10.25 a first|DELETE 2 3.00 b second|INSERT|INSERT", Sql("SELECT string_agg(concat_ws(' ', tg_mode, id, amount, note, memo), '|' ORDER BY log_ymd, id) FROM log_orders"))
+        Assert.Equal("DELETE,INSERT,UPDATE", Sql("SELECT string_agg(event_manipulation, ',' ORDER BY event_manipulation) FROM information_schema.triggers WHERE event_object_table = 'orders'"))
         Discard(f)
     End Sub
 
