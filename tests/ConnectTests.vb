@@ -1,8 +1,8 @@
-''' <summary>J2 connect, J3 connection list, J13 disconnect, J15 debug mode.</summary>
+''' <summary>Connect, connection list, disconnect, debug mode.</summary>
 Public Class ConnectTests
 
     <Fact>
-    Public Sub J2_GoodValuesConnectListTheTablesAndLockThePanel()
+    Public Sub GoodValuesConnectListTheTablesAndLockThePanel()
         Dim f As frmMain = ShowConnected()
         Assert.Contains("PostgreSQL.に接続しました.", LogText(f))
         Assert.True(f.panTables.Enabled)
@@ -15,7 +15,7 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
-    Public Sub J2_InputChecksRunInOrderWithMessageFocusAndLogLine()
+    Public Sub InputChecksRunInOrderWithMessageFocusAndLogLine()
         Dim f As frmMain = ShowForm()
         ' Each case: host, port, db, user, password, the field that gets the focus, the log line.
         Dim cases = {({"", "5432", "d", "u", "p"}, f.txtNpgSQLHostName, "Host Name.が未設定です."),
@@ -45,7 +45,7 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
-    Public Sub J2_WrongPasswordOrServerDownLeaveThePanelOpenWithAnErrorLine()
+    Public Sub WrongPasswordOrServerDownLeaveThePanelOpenWithAnErrorLine()
         Dim f As frmMain = ShowForm()
         For Each strPort As String In {Port, "1"}
             Using d As New Dialogs
@@ -61,7 +61,7 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
-    Public Sub J3_DoubleClickOnASavedEntryFillsTheFieldsAndConnects()
+    Public Sub DoubleClickOnASavedEntryFillsTheFieldsAndConnects()
         Dim f As frmMain = ShowConnected()
         f.cmdDisConnect.PerformClick()
         f.cmdPostgreSQLClear.PerformClick()
@@ -75,7 +75,7 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
-    Public Sub J13_DisconnectEmptiesTheListsAndUnlocksTheConnectionPanel()
+    Public Sub DisconnectEmptiesTheListsAndUnlocksTheConnectionPanel()
         Dim f As frmMain = ShowConnected()
         f.lstTables.SelectedIndex = 0
         f.cmdAdd1.PerformClick()
@@ -92,7 +92,7 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
-    Public Sub J15_DebugModeWritesTheTableListSqlToAFile()
+    Public Sub DebugModeWritesTheTableListSqlToAFile()
         ResetDb()
         Environment.SetEnvironmentVariable("DORNERO_DEBUG", "1")
         Dim f As frmMain = ShowForm()

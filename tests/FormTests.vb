@@ -1,10 +1,10 @@
 Imports System.IO
 
-''' <summary>J1 start, J4 clear, J7 move tables, J14 close.</summary>
+''' <summary>Start, clear, move tables, close.</summary>
 Public Class FormTests
 
     <Fact>
-    Public Sub J1_StartOpensTheWindowWithTheTablePanelDisabled()
+    Public Sub StartOpensTheWindowWithTheTablePanelDisabled()
         Dim f As frmMain = ShowForm()
         Assert.Equal(691, f.Width)
         Assert.Equal(513, f.Height)
@@ -20,7 +20,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub J4_ClearEmptiesTheFieldsAndSetsPort5432()
+    Public Sub ClearEmptiesTheFieldsAndSetsPort5432()
         Dim f As frmMain = ShowForm()
         f.txtNpgSQLHostName.Text = "10.0.0.1"
         f.txtNpgSQLPort.Text = "6000"
@@ -33,7 +33,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub J7_MoveButtonsMoveSelectedAndAllTablesBothWays()
+    Public Sub MoveButtonsMoveSelectedAndAllTablesBothWays()
         Dim f As frmMain = ShowConnected()
         Dim intAll As Integer = f.lstTables.Items.Count
 
@@ -58,7 +58,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub J14_CloseSavesWhatTheNextStartAndConnectRestore()
+    Public Sub CloseSavesWhatTheNextStartAndConnectRestore()
         Dim f As frmMain = ShowConnected()
         f.txtTriggerName.Text = "hist_"
         f.Location = New Point(40, 30)

@@ -1,11 +1,11 @@
 Imports System.IO
 Imports Npgsql
 
-''' <summary>L1 to L6: the module calls that the program does not make itself.</summary>
+''' <summary>The module calls that the program does not make itself.</summary>
 Public Class ModuleTests
 
     <Fact>
-    Public Sub L1_DbSettingFileIsWrittenWhenMissingAndReadWithItsFiveKeys()
+    Public Sub DbSettingFileIsWrittenWhenMissingAndReadWithItsFiveKeys()
         For Each bolRoaming As Boolean In {False, True}
             Dim strFile As String = Path.Combine(If(bolRoaming, basPostgreSQL.pGetFolderRoamingFENDADEXSetting(), basFile.pGetFolderAppPathSetting()), "DbSetting.txt")
             Dim sjis = Text.Encoding.GetEncoding("Shift-JIS")
@@ -29,7 +29,7 @@ Public Class ModuleTests
     End Sub
 
     <Fact>
-    Public Sub L2_ConnectionOpensAndAWrongPasswordFailsIntoTheLogWithoutADialog()
+    Public Sub ConnectionOpensAndAWrongPasswordFailsIntoTheLogWithoutADialog()
         Dim inf As New basComm.pinfDbSetting With {.strHostName = Host, .lngPort = CLng(Port), .strUserName = User,
                                                    .strPassword = Password, .strDBname = DbName}
         Dim conn As NpgsqlConnection = Nothing
@@ -51,7 +51,7 @@ Public Class ModuleTests
     End Sub
 
     <Fact>
-    Public Sub L3_ImportLogRowIsInsertedAndAMissingTableFailsWithAMessage()
+    Public Sub ImportLogRowIsInsertedAndAMissingTableFailsWithAMessage()
         ResetDb()
         Sql(File.ReadAllText(Path.Combine(basFile.pGetAppPath(), "../../../../src/sql/_log_import_table.sql")))
         Dim iLog = basPostgreSQL.pSetpiLogImportTable("t_sales", "P01", "import", "amount", "ABCDEFGHIJ")
@@ -72,7 +72,7 @@ Public Class ModuleTests
     End Sub
 
     <Fact>
-    Public Sub L4_PartitionBoundIsSplitIntoStartAndEndDates()
+    Public Sub PartitionBoundIsSplitIntoStartAndEndDates()
         Dim strStart As String = "", strEnd As String = "keep"
         Assert.Equal(basComm.eRetCode.ok, basPostgreSQL.pGetPartitionExpressionDate("FOR VALUES FROM ('2024-01-01') TO ('2024-02-01')", strStart, strEnd))
         Assert.Equal(("2024/01/01", "2024/02/01"), (strStart, strEnd))
@@ -84,7 +84,7 @@ Public Class ModuleTests
     End Sub
 
     <Fact>
-    Public Sub L6_UrlDecodeAndSleepWithDoEvents()
+    Public Sub UrlDecodeAndSleepWithDoEvents()
         Assert.Equal("a b+c/ログ", basCommNet4.pURLDecode("a+b%2Bc%2F%E3%83%AD%E3%82%B0"))
         Dim sw As Stopwatch = Stopwatch.StartNew()
         basCommNet4.pSleepDoEvents(25)

@@ -1,10 +1,10 @@
 Imports System.IO
 
-''' <summary>J5 table list, J6 hidden-table file, J12 check triggers.</summary>
+''' <summary>Table list, hidden-table file, check triggers.</summary>
 Public Class TableTests
 
     <Fact>
-    Public Sub J5_TableListTagsTriggersAndAppliesTheFilterAndHiddenPrefixes()
+    Public Sub TableListTagsTriggersAndAppliesTheFilterAndHiddenPrefixes()
         Dim f As frmMain = ShowConnected()
         File.Delete(HiddenFile())
         f.cmdTableList.PerformClick()
@@ -30,7 +30,7 @@ Public Class TableTests
     End Sub
 
     <Fact>
-    Public Sub J6_HiddenTableFileIsWrittenWithItsNotesAndOpenedInTheEditor()
+    Public Sub HiddenTableFileIsWrittenWithItsNotesAndOpenedInTheEditor()
         Dim f As frmMain = ShowConnected()
         File.Delete(HiddenFile())
         ClearOpened()
@@ -41,7 +41,7 @@ Public Class TableTests
     End Sub
 
     <Fact>
-    Public Sub J12_CheckReportsMismatchedLogTablesAndMovesThemToTheCreationList()
+    Public Sub CheckReportsMismatchedLogTablesAndMovesThemToTheCreationList()
         Dim f As frmMain = ShowConnected()
         Using d As New Dialogs
             f.cmdCheckTrigger.PerformClick()

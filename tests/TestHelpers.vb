@@ -78,7 +78,7 @@ Module TestHelpers
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Closes the form without the saving of its Close button (J14 tests that).</summary>
+    ''' <summary>Closes the form without the saving of its Close button (the close test covers that).</summary>
     Public Sub Discard(f As frmMain)
         f.Dispose()
     End Sub

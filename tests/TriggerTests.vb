@@ -1,10 +1,10 @@
 Imports System.IO
 
-''' <summary>J8 trigger script, J9 history folder, J10 output folder, J11 dropping a folder.</summary>
+''' <summary>Trigger script, history folder, output folder, dropping a folder.</summary>
 Public Class TriggerTests
 
     <Fact>
-    Public Sub J8_CreateRefusesAMissingNameModeOrTable()
+    Public Sub CreateRefusesAMissingNameModeOrTable()
         Dim f As frmMain = ShowConnected()
         ' Each case: the name emptied or the list or modes cleared, and the control that gets the focus
         ' (none for the modes: the focus goes to chkINSERT, which the designer disables).
@@ -41,7 +41,7 @@ Public Class TriggerTests
     End Sub
 
     <Fact>
-    Public Sub J8_ScriptCreatesLogTablesAndTriggersThatKeepTheOldRows()
+    Public Sub ScriptCreatesLogTablesAndTriggersThatKeepTheOldRows()
         Dim f As frmMain = ShowConnected()
         f.chkINSERT.Checked = True
         f.chkUPDATE.Checked = True
@@ -77,7 +77,7 @@ Public Class TriggerTests
     End Sub
 
     <Fact>
-    Public Sub J9_HistoryOpensTheConnectionsTriggerFolder()
+    Public Sub HistoryOpensTheConnectionsTriggerFolder()
         Dim f As frmMain = ShowConnected()
         ClearOpened()
         f.cmdOpenTriggerFolder.PerformClick()
@@ -86,7 +86,7 @@ Public Class TriggerTests
     End Sub
 
     <Fact>
-    Public Sub J10_OpenShowsTheOutputFolderOrTheDesktopWhenItIsMissing()
+    Public Sub OpenShowsTheOutputFolderOrTheDesktopWhenItIsMissing()
         Dim f As frmMain = ShowConnected()
         ClearOpened()
         Dim strFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "dorneRo-out")).FullName
@@ -99,7 +99,7 @@ Public Class TriggerTests
     End Sub
 
     <Fact>
-    Public Sub J11_DroppingOneFolderSetsTheBoxAndFilesOrSeveralItemsAreRefused()
+    Public Sub DroppingOneFolderSetsTheBoxAndFilesOrSeveralItemsAreRefused()
         Dim f As frmMain = ShowConnected()
         Dim strFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "drop-here")).FullName
         Dim strFile As String = Path.Combine(strFolder, "a.txt")
