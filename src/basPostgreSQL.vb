@@ -481,7 +481,7 @@ Module basPostgreSQL
 
         Finally
 
-            CType(objNpgSQLCommand, IDisposable).Dispose()
+            objNpgSQLCommand.Dispose()
 
         End Try
 
@@ -686,7 +686,7 @@ Module basPostgreSQL
 
         Finally
 
-            CType(objNpgSQLCommand, IDisposable).Dispose()
+            objNpgSQLCommand.Dispose()
 
         End Try
 
@@ -788,7 +788,7 @@ Module basPostgreSQL
 
         Finally
 
-            CType(objCommand, IDisposable).Dispose()
+            objCommand.Dispose()
 
         End Try
 

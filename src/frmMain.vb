@@ -640,7 +640,7 @@ Exit_Try:
             e.DrawBackground()
 
             '-- TRIGGER 設定がある場合には青字にする
-            If strWork.IndexOf("@@TRIGGER@@") = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
+            If strWork.IndexOf(basPostgreSQL.pMSG_TRIGGER) = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
                 'NoAction
             Else
                 ' Reached only for a tagged row that is not selected. Selected rows keep the
@@ -678,7 +678,7 @@ Exit_Try:
             e.DrawBackground()
 
             '-- TRIGGER 設定がある場合には青字にする
-            If strWork.IndexOf("@@TRIGGER@@") = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
+            If strWork.IndexOf(basPostgreSQL.pMSG_TRIGGER) = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
                 'NoAction
             Else
                 ' Same rule as in the table list: blue on pink only for a tagged row that is not
@@ -714,7 +714,7 @@ Exit_Try:
             e.DrawBackground()
 
             '-- TRIGGER 設定がある場合には青字にする
-            If strWork.IndexOf("@@TRIGGER@@") = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
+            If strWork.IndexOf(basPostgreSQL.pMSG_TRIGGER) = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
                 'NoAction
             Else
                 ' Same rule as in the table list: blue on pink only for a tagged line that is not
@@ -1260,10 +1260,10 @@ Exit_Try:
         ' sight. Example: host "db1" and user "app" give "db1" plus 17 spaces, a tab, "app", a
         ' tab, 100 spaces and the password, and so on.
         strDbInfo = basComm.pAddRightSpace(strHost, 20)
-        strDbInfo = strDbInfo & Chr(9) & strDbUser
-        strDbInfo = strDbInfo & Chr(9) & mSPACE100 & strDbPswd
-        strDbInfo = strDbInfo & Chr(9) & mSPACE100 & strDbName
-        strDbInfo = strDbInfo & Chr(9) & mSPACE100 & intPort.ToString
+        strDbInfo = strDbInfo & vbTab & strDbUser
+        strDbInfo = strDbInfo & vbTab & mSPACE100 & strDbPswd
+        strDbInfo = strDbInfo & vbTab & mSPACE100 & strDbName
+        strDbInfo = strDbInfo & vbTab & mSPACE100 & intPort.ToString
 
         With pNpgSQLConnStr
             .Host = strHost
@@ -1465,14 +1465,14 @@ Exit_Try:
                 If basComm.pIn2String(objReader.Item("TRG"), False, "", False).Length = 0 Then
                     strTrg = ""
                 Else
-                    strTrg = "@@TRIGGER@@"
+                    strTrg = basPostgreSQL.pMSG_TRIGGER
                     intCount = intCount + 1
                 End If
 
                 ' Item layout: the upper-cased table name, 100 spaces, a tab, then "@@TRIGGER@@"
                 ' or nothing. NPGCreateTrigger splits on the tab and NPGCheckTrigger on "@", both
                 ' trimming, so this layout must stay in step with them.
-                lstTables.Items.Add(strTable & mSPACE100 & Chr(9) & strTrg)
+                lstTables.Items.Add(strTable & mSPACE100 & vbTab & strTrg)
 LOOP_NEXT:
             End While
             objReader.Close() 'Reader閉じる
@@ -1582,7 +1582,7 @@ Exit_Try:
                 strWork = CStr(lstCreate.Items(j))
                 ' Splitting on the tab and trimming drops the padding and tag set in
                 ' NPGGetTableList.
-                strSplitBKT = strWork.Split(Chr(9))
+                strSplitBKT = strWork.Split(vbTab)
                 strTable = strSplitBKT(0).Trim
 
                 'テーブル一覧リストに項目追加
