@@ -47,8 +47,6 @@ Module basPostgreSQL
         Public bolFind As Boolean
     End Structure
 
-    Private mMSG_APP As String = ""
-
     Public Const pMSG_TRIGGER As String = "@@TRIGGER@@"
 
 
@@ -412,10 +410,6 @@ Module basPostgreSQL
 
         pPostgreSQLTableNmToFieldInfo = eRetCode.failed
 
-        Dim rc As eRetCode = eRetCode.failed
-
-        Dim strWk As String = ""
-
         Dim objNpgSQLCommand As New NpgsqlCommand
         Dim dataReader As NpgsqlDataReader = Nothing
 
@@ -499,8 +493,6 @@ Module basPostgreSQL
 
         pPostgreSQLCheckTrigger = eRetCode.failed
 
-        Dim rc As eRetCode = eRetCode.failed
-
         Dim strWk As String = ""
 
         Dim objNpgSQLCommand As New NpgsqlCommand
@@ -518,8 +510,6 @@ Module basPostgreSQL
         Dim ct As Integer = 0
         Dim ct1 As Integer = 0
         Dim ct2 As Integer = 0
-
-        Dim strTb As String = ""
 
         Dim intErrCt As Integer = 0
 
@@ -698,8 +688,6 @@ Module basPostgreSQL
 
 
         pINSERTlogImportTable = eRetCode.failed
-
-        Dim rc As eRetCode = eRetCode.failed
 
         ' Whole seconds between start and end; for example, 10:00:00 to 10:01:30 gives 90.
         ' iLog.lngTrnSecond is not used.

@@ -911,7 +911,6 @@ Exit_Try:
         Dim strFile As String = ""
         Dim strWork As String
         Dim intPos As Integer = 0
-        Dim dblWork As Double = 0
         Dim strItem As String
         Dim strValue As String = ""
         Dim dblValue As Double = 0
@@ -1017,7 +1016,6 @@ Exit_Try:
         Dim strPathFile As String = ""
         Dim strWork As String
         Dim intPos As Integer = 0
-        Dim dblWork As Double = 0
         Dim strItem As String
         Dim strValue As String = ""
         Dim dblValue As Double = 0
