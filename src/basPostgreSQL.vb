@@ -144,7 +144,7 @@ Module basPostgreSQL
 
         pGetDbConnectSetting = eRetCode.failed
 
-        Dim Path As String = pGetFolderAppPathSetting()
+        Dim strPath As String = pGetFolderAppPathSetting()
 
         Const cFILE_NAME As String = "DbSetting.txt"
 
@@ -161,19 +161,19 @@ Module basPostgreSQL
         Dim strKey As String = ""
         Dim strValue As String = ""
         Dim bolValue As Boolean = False
-        Dim lngValue As Double = 0
+        Dim dblValue As Double = 0
 
         Dim intCt As Integer = 0
 
         If bolFolderRoaming = False Then
 
         Else
-            Path = pGetFolderRoamingFENDADEXSetting()
+            strPath = pGetFolderRoamingFENDADEXSetting()
         End If
 
-        strPathFile = pAdd_PathFileNet(Path, cFILE_NAME)
+        strPathFile = pAdd_PathFileNet(strPath, cFILE_NAME)
 
-        pCreateFolder(Path)
+        pCreateFolder(strPath)
 
         ' Cleared first, so a key absent from the file leaves an empty value or port 0.
         With rInfDB
@@ -221,7 +221,7 @@ Module basPostgreSQL
 
                 strWk = "作成先は.下記になります."
                 Call rLogs.Add(strWk)
-                strWk = " " & Path
+                strWk = " " & strPath
                 Call rLogs.Add(strWk)
 
 
@@ -258,7 +258,7 @@ Module basPostgreSQL
                     bolValue = False
                 End If
 
-                lngValue = pIn2Number(strValue)
+                dblValue = pIn2Number(strValue)
 
                 ' Lines whose text before the first colon is not a known key, such as "# Create
                 ' Date : ...", are ignored.
@@ -268,7 +268,7 @@ Module basPostgreSQL
                         intCt += 1
 
                     Case "PORT:"
-                        rInfDB.lngPort = lngValue
+                        rInfDB.lngPort = dblValue
                         intCt += 1
 
                     Case "USER_NAME:"

@@ -816,9 +816,9 @@ Exit_Try:
     End Sub
 
     ''' <summary>BD接続情報を復元</summary>
-    ''' <param name="bolGet">TRUE(取得)/FALSE(保存)</param>
+    ''' <param name="eGS">eGet(取得)/eSave(保存)</param>
     ''' <remarks></remarks>
-    Private Sub GetSaveFormDBListPostgreSQL(ByVal bolGet As basComm.eGetSave)
+    Private Sub GetSaveFormDBListPostgreSQL(ByVal eGS As basComm.eGetSave)
         '#### BD接続情報を復元
         Dim strFileName As String = ""
 
@@ -829,7 +829,7 @@ Exit_Try:
         Dim intPos As Integer = 0
         strFileName = basFile.pAdd_PathFileNet(strPathFileName, Me.Name & ".DbListPostgreSQL.ini")
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eGS = basComm.eGetSave.eGet Then
 
             '#### Normal
             '' 設定フォルダにあるものを復元する
@@ -903,9 +903,9 @@ Exit_Try:
     End Sub
 
     ''' <summary>共通情報を復元. EXEフォルダに作成</summary>
-    ''' <param name="bolGet">TRUE(取得)/FALSE(保存)</param>
+    ''' <param name="eGS">eGet(取得)/eSave(保存)</param>
     ''' <remarks></remarks>
-    Private Sub GetSaveFormSetting(ByVal bolGet As basComm.eGetSave)
+    Private Sub GetSaveFormSetting(ByVal eGS As basComm.eGetSave)
         '#### 共通情報を復元
         Dim strPath As String = basFile.pGetPath2GalratecAppSettingExeRoute()
         Dim strFile As String = ""
@@ -919,7 +919,7 @@ Exit_Try:
         '#### ファイル名を決定
         strFile = basFile.pAdd_PathFile(strPath, basFile.pGetApp2RouteExecuteName() & "_" & Me.Name & "_Setting.ini")
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eGS = basComm.eGetSave.eGet Then
             '#### PostgreSQL接続情報
             txtNpgSQLHostName.Text = ""
             txtNpgSQLPort.Text = "5432"
@@ -1007,9 +1007,9 @@ Exit_Try:
         End If
     End Sub
     ''' <summary>接続DB単位に、設定を復元</summary>
-    ''' <param name="bolGet">TRUE(取得)/FALSE(保存)</param>
+    ''' <param name="eGS">eGet(取得)/eSave(保存)</param>
     ''' <remarks></remarks>
-    Private Sub GetSaveFormSettingConnectDB(ByVal bolGet As basComm.eGetSave)
+    Private Sub GetSaveFormSettingConnectDB(ByVal eGS As basComm.eGetSave)
         '#### 共通情報を復元
         Dim strPath As String = basCommForm.pGetFolderSetting()
         Dim strFile As String = GetFileNameToConnectDB() & ".txt"
@@ -1024,7 +1024,7 @@ Exit_Try:
         '#### ファイル名を決定
         strPathFile = basFile.pAdd_PathFile(strPath, strFile)
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eGS = basComm.eGetSave.eGet Then
             ' #### コンポーネントの初期値
             txtHeader.Text = ""
             txtTriggerName.Text = "trg_"
@@ -1526,7 +1526,7 @@ Exit_Try:
         ' The prefixes are lower-cased, while the table name keeps its upper case from the list.
         ' The script leaves names unquoted, so PostgreSQL folds them: "trg_" and "ORDERS" give a
         ' trigger named trg_orders.
-        Dim strInsert As String = txtTriggerName.Text.Trim.ToLower
+        Dim strTrigger As String = txtTriggerName.Text.Trim.ToLower
         Dim strFunc As String = txtFuncName.Text.Trim.ToLower
         Dim strLog As String = txtLogName.Text.Trim.ToLower
         Dim strTrgTblName As String = ""
@@ -1569,7 +1569,7 @@ Exit_Try:
         End If
 
         ' ##### TRIGGER_NAME
-        strInsert = basPostgreSQL.pChkLast1(strInsert)
+        strTrigger = basPostgreSQL.pChkLast1(strTrigger)
         strFunc = basPostgreSQL.pChkLast1(strFunc)
         strLog = basPostgreSQL.pChkLast1(strLog)
 
@@ -1587,7 +1587,7 @@ Exit_Try:
                 listTable.Add(strTable)
 
                 strTrgFncName = strFunc & strTable
-                strTrgTblName = strInsert & strTable
+                strTrgTblName = strTrigger & strTable
                 strLogTblName = strLog & strTable
 
                 basComm.pRetVal = basPostgreSQL.pPostgreSQLTableNmToFieldInfo(mNpgSQLConn, strTable, listFields, strMsg)
