@@ -67,12 +67,12 @@ Module basCommForm
     End Sub
 
     ''' <summary>フォームのボタンを有効/無効にする. bolChild: パネル内のボタンも</summary>
-    Public Sub pEnabledCommandBoutton(ByVal ctlParent As Control, ByVal bolEnabled As Boolean, ByVal bolTextBox As Boolean, ByVal bolChild As Boolean)
+    Public Sub pEnabledCommandButton(ByVal ctlParent As Control, ByVal bolEnabled As Boolean, ByVal bolTextBox As Boolean, ByVal bolChild As Boolean)
         For Each ctl As Control In ctlParent.Controls
             If TypeOf ctl Is Button Then
                 ctl.Enabled = bolEnabled
             ElseIf bolChild Then
-                pEnabledCommandBoutton(ctl, bolEnabled, bolTextBox, bolChild)
+                pEnabledCommandButton(ctl, bolEnabled, bolTextBox, bolChild)
             End If
         Next
     End Sub

@@ -484,12 +484,12 @@ Module basPostgreSQL
 
     ''' <summary>
     ''' For each table with triggers, compares its column names with those of its log table. Tables
-    ''' with any mismatch go to rUnMacth, and the details go to rLog.
+    ''' with any mismatch go to rUnMatch, and the details go to rLog.
     ''' </summary>
     Public Function pPostgreSQLCheckTrigger(ByVal NpgSQLConn As NpgsqlConnection _
                                       , ByVal strHeaderLogTB As String _
                                       , ByRef rLog As List(Of String) _
-                                      , ByRef rUnMacth As List(Of String)) As eRetCode
+                                      , ByRef rUnMatch As List(Of String)) As eRetCode
 
         pPostgreSQLCheckTrigger = eRetCode.failed
 
@@ -519,7 +519,7 @@ Module basPostgreSQL
 
         ' Both output lists are replaced, so anything the caller put in them is discarded.
         rLog = New List(Of String)
-        rUnMacth = New List(Of String)
+        rUnMatch = New List(Of String)
 
         Try
 
@@ -573,7 +573,7 @@ Module basPostgreSQL
                     pRetVal = pPostgreSQLTableNmToFieldInfo(NpgSQLConn, rcdTrigger(ct1), rcdFDMain, strWk)
 
                     ' A failed or empty column lookup skips the table. No error is counted, and
-                    ' the table is not added to rUnMacth.
+                    ' the table is not added to rUnMatch.
                     If pRetVal = eRetCode.failed Then
                         Continue For
                     End If
@@ -657,7 +657,7 @@ Module basPostgreSQL
                         strWk = strSpace & "一致していました."
                     Else
                         strWk = strSpace & "[ERROR] : " & intErrCt.ToString & " 件のエラーがありました."
-                        rUnMacth.Add(rcdTrigger(ct1))
+                        rUnMatch.Add(rcdTrigger(ct1))
                     End If
 
                     rLog.Add(strWk)

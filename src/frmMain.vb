@@ -151,7 +151,7 @@ Public Class frmMain
         End If
 
         '#### ボタンを無効にする.
-        basCommForm.pEnabledCommandBoutton(Me, False, False, True)
+        basCommForm.pEnabledCommandButton(Me, False, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, True, "PostgreSQL.接続中です...", 3)
@@ -182,7 +182,7 @@ Exit_Try:
         panPostgreSQL.Enabled = Not panTables.Enabled
 
         '#### ボタンを有効にする
-        basCommForm.pEnabledCommandBoutton(Me, True, False, True)
+        basCommForm.pEnabledCommandButton(Me, True, False, True)
 
         '#### メッセージラベルを閉じる
         basCommForm.pShowMessageLabel(Me, lblMessage, False, "接続中です...", 3)
@@ -315,7 +315,7 @@ Exit_Try:
             End If
 
             '#### ボタンを無効にする.
-            basCommForm.pEnabledCommandBoutton(Me, False, False, True)
+            basCommForm.pEnabledCommandButton(Me, False, False, True)
 
             '#### メッセージラベル表示
             basCommForm.pShowMessageLabel(Me, lblMessage, True, "作成中です...", 3)
@@ -333,7 +333,7 @@ Exit_Try:
 
         Loop While False
         '#### ボタンを有効にする
-        basCommForm.pEnabledCommandBoutton(Me, True, False, True)
+        basCommForm.pEnabledCommandButton(Me, True, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, False, "取得中です...", 3)
@@ -341,7 +341,7 @@ Exit_Try:
         mbolEvents = False
     End Sub
 
-    ''' <summary>[Log Triger]チェック</summary>
+    ''' <summary>[Log Trigger]チェック</summary>
     Private Sub cmdCheckTrigger_Click(sender As System.Object, e As System.EventArgs) Handles cmdCheckTrigger.Click
         If mbolEvents = True Then
             Return
@@ -349,7 +349,7 @@ Exit_Try:
         mbolEvents = True
 
         '#### ボタンを無効にする.
-        basCommForm.pEnabledCommandBoutton(Me, False, False, True)
+        basCommForm.pEnabledCommandButton(Me, False, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, True, "チェック中です...", 3)
@@ -360,7 +360,7 @@ Exit_Try:
         lstCreate.Focus()
 
         '#### ボタンを有効にする
-        basCommForm.pEnabledCommandBoutton(Me, True, False, True)
+        basCommForm.pEnabledCommandButton(Me, True, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, False, "取得中です...", 3)
@@ -400,7 +400,7 @@ Exit_Try:
         mbolEvents = True
 
         '#### ボタンを無効にする.
-        basCommForm.pEnabledCommandBoutton(Me, False, False, True)
+        basCommForm.pEnabledCommandButton(Me, False, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, True, "取得中です...", 3)
@@ -408,7 +408,7 @@ Exit_Try:
         Call NPGGetTableList()
 
         '#### ボタンを有効にする
-        basCommForm.pEnabledCommandBoutton(Me, True, False, True)
+        basCommForm.pEnabledCommandButton(Me, True, False, True)
 
         '#### メッセージラベル表示
         basCommForm.pShowMessageLabel(Me, lblMessage, False, "取得中です...", 3)
@@ -774,7 +774,7 @@ Exit_Try:
         txtFolderPut.Focus()
 
         '#### ボタンを有効にする
-        basCommForm.pEnabledCommandBoutton(Me, True, False, True)
+        basCommForm.pEnabledCommandButton(Me, True, False, True)
         basCommForm.pShowMessageLabel(Me, lblMessage, False, "取得中です...", 3)
         Application.DoEvents()
     End Sub
@@ -1506,7 +1506,7 @@ Exit_Try:
         Dim strWork As String = ""
         Dim strSplitBKT() As String = Nothing
         Dim listTable As New List(Of String) ' 操作対象テーブル
-        Dim listTrogger As New List(Of String)  ' 出力内容
+        Dim listTrigger As New List(Of String)  ' 出力内容
         Dim ofs As IO.StreamWriter = Nothing
 
         Dim j As Integer = 0
@@ -1593,40 +1593,40 @@ Exit_Try:
                 basComm.pRetVal = basPostgreSQL.pPostgreSQLTableNmToFieldInfo(mNpgSQLConn, strTable, listFields, strMsg)
 
                 ' #### ファイルへの書き込み
-                listTrogger.Add("-- ")
-                listTrogger.Add("-- " & strTable)
-                listTrogger.Add("-- ")
-                listTrogger.Add("")
+                listTrigger.Add("-- ")
+                listTrigger.Add("-- " & strTable)
+                listTrigger.Add("-- ")
+                listTrigger.Add("")
 
                 ' When column information cannot be read, the script gets only error comments for
                 ' this table, and the loop goes on with the next one.
                 If basComm.pRetVal = basComm.eRetCode.failed Then
                     intError = intError + 1
-                    listTrogger.Add("-- [ERROR] : [Information_schema.columns]の取得に失敗しました.")
-                    listTrogger.Add("-- [ERROR] : " & strMsg)
-                    listTrogger.Add("-- ")
+                    listTrigger.Add("-- [ERROR] : [Information_schema.columns]の取得に失敗しました.")
+                    listTrigger.Add("-- [ERROR] : " & strMsg)
+                    listTrigger.Add("-- ")
                     Continue For
                 End If
 
                 '#### 既存のものがあれば削除
-                listTrogger.Add("-- 既存のものがあれば削除する...")
+                listTrigger.Add("-- 既存のものがあれば削除する...")
                 ' Only the trigger and function are dropped before being recreated. The log table
                 ' is never dropped, so history already recorded is left in place.
-                listTrogger.Add("DROP TRIGGER IF EXISTS " & strTrgTblName & " ON " & strTable & ";")
-                listTrogger.Add("DROP FUNCTION IF EXISTS " & strTrgFncName & ";")
-                listTrogger.Add("")
+                listTrigger.Add("DROP TRIGGER IF EXISTS " & strTrgTblName & " ON " & strTable & ";")
+                listTrigger.Add("DROP FUNCTION IF EXISTS " & strTrgFncName & ";")
+                listTrigger.Add("")
                 ' ####  LOG TABLE の作成 ####
-                listTrogger.Add("-- 履歴(ログ)テーブルを作成する.")
-                listTrogger.Add("-- 履歴(ログ)テーブルには、PRIMARY KEYおよびINDEXは作成しません.")
-                listTrogger.Add("-- 必要なときは、適時作成してください.")
-                listTrogger.Add("")
-                listTrogger.Add("CREATE TABLE " & strLogTblName)
-                listTrogger.Add(" ( ")
+                listTrigger.Add("-- 履歴(ログ)テーブルを作成する.")
+                listTrigger.Add("-- 履歴(ログ)テーブルには、PRIMARY KEYおよびINDEXは作成しません.")
+                listTrigger.Add("-- 必要なときは、適時作成してください.")
+                listTrigger.Add("")
+                listTrigger.Add("CREATE TABLE " & strLogTblName)
+                listTrigger.Add(" ( ")
                 ' Log rows carry the time and the operation first, then one column per source
                 ' column with the same type name. Every column allows NULL and there is no key or
                 ' index.
-                listTrogger.Add(strHead5 & "  log_ymd timestamp with time zone NULL ")
-                listTrogger.Add(strHead5 & ", tg_mode varchar(10) NULL ")
+                listTrigger.Add(strHead5 & "  log_ymd timestamp with time zone NULL ")
+                listTrigger.Add(strHead5 & ", tg_mode varchar(10) NULL ")
                 ' メインテーブルのフィールド名(DBのカラムではない)を命令に積む
                 For k = 0 To listFields.Count - 1
                     infField = listFields(k)
@@ -1658,75 +1658,75 @@ Exit_Try:
                     End If
 
                     strWork = strWork & " NULL "
-                    listTrogger.Add(strWork)
+                    listTrigger.Add(strWork)
 
                 Next
-                listTrogger.Add(" )")
+                listTrigger.Add(" )")
                 ' PARTITION BY RANGE goes between the closing parenthesis and the semicolon. The
                 ' script creates no partitions, so inserts into the log table fail until a
                 ' partition covering the log_ymd value exists.
                 If chkPartiton.Checked = True Then
-                    listTrogger.Add("PARTITION BY RANGE (log_ymd) ")
+                    listTrigger.Add("PARTITION BY RANGE (log_ymd) ")
                 End If
-                listTrogger.Add(" ;")
-                listTrogger.Add("")
+                listTrigger.Add(" ;")
+                listTrigger.Add("")
 
                 ' ####  トリガープロシージャを作成する
-                listTrogger.Add("-- トリガープロシージャを作成する.")
-                listTrogger.Add("")
-                listTrogger.Add("CREATE Or REPLACE FUNCTION " & strTrgFncName & "() RETURNS TRIGGER AS $$")
-                listTrogger.Add("DECLARE")
-                listTrogger.Add(strHead5 & strTrgFncName & "_id bigint;")
-                listTrogger.Add("BEGIN")
+                listTrigger.Add("-- トリガープロシージャを作成する.")
+                listTrigger.Add("")
+                listTrigger.Add("CREATE Or REPLACE FUNCTION " & strTrgFncName & "() RETURNS TRIGGER AS $$")
+                listTrigger.Add("DECLARE")
+                listTrigger.Add(strHead5 & strTrgFncName & "_id bigint;")
+                listTrigger.Add("BEGIN")
                 ' The first mode opens IF TG_OP = '<mode>' and each later one ELSIF TG_OP = '<mode>',
                 ' so every firing is logged under its own operation.
                 For k = 0 To listMode.Count - 1
                     If k = 0 Then
-                        listTrogger.Add(strHead5 & "IF (TG_OP = '" & listMode(k) & "') THEN")
+                        listTrigger.Add(strHead5 & "IF (TG_OP = '" & listMode(k) & "') THEN")
                     Else
-                        listTrogger.Add(strHead5 & "ELSIF (TG_OP = '" & listMode(k) & "') THEN")
+                        listTrigger.Add(strHead5 & "ELSIF (TG_OP = '" & listMode(k) & "') THEN")
                     End If
-                    listTrogger.Add(strHead7 & "INSERT INTO " & strLogTblName & " (")
+                    listTrigger.Add(strHead7 & "INSERT INTO " & strLogTblName & " (")
 
-                    listTrogger.Add(strHead10 & " log_ymd")
-                    listTrogger.Add(strHead10 & ",tg_mode")
+                    listTrigger.Add(strHead10 & " log_ymd")
+                    listTrigger.Add(strHead10 & ",tg_mode")
                     ' メインテーブルのフィールド名(DBのカラムではない)を命令に積む
                     For l = 0 To listFields.Count - 1
                         infField = listFields(l)
-                        listTrogger.Add(strHead10 & "," & infField.strFieldNm)
+                        listTrigger.Add(strHead10 & "," & infField.strFieldNm)
                     Next
-                    listTrogger.Add(strHead7 & ") VALUES (")
+                    listTrigger.Add(strHead7 & ") VALUES (")
                     ' CURRENT_TIMESTAMP is the start time of the transaction, so all rows changed
                     ' in one transaction share the same log_ymd.
-                    listTrogger.Add(strHead10 & "  CURRENT_TIMESTAMP ")
-                    listTrogger.Add(strHead10 & ",'" & listMode(k) & "'")
+                    listTrigger.Add(strHead10 & "  CURRENT_TIMESTAMP ")
+                    listTrigger.Add(strHead10 & ",'" & listMode(k) & "'")
                     For l = 0 To listFields.Count - 1
                         infField = listFields(l)
                         ' OLD holds the row as it was before the change, which is the value the
                         ' log keeps.
-                        listTrogger.Add(strHead10 & ",OLD." & infField.strFieldNm)
+                        listTrigger.Add(strHead10 & ",OLD." & infField.strFieldNm)
                     Next
-                    listTrogger.Add(strHead7 & ");")
+                    listTrigger.Add(strHead7 & ");")
                 Next
-                listTrogger.Add(strHead5 & "end if;")
+                listTrigger.Add(strHead5 & "end if;")
                 ' The return value of an AFTER row trigger is ignored, so NULL is enough.
-                listTrogger.Add("RETURN NULL;")
-                listTrogger.Add("END")
-                listTrogger.Add("$$ LANGUAGE plpgsql;")
-                listTrogger.Add("")
+                listTrigger.Add("RETURN NULL;")
+                listTrigger.Add("END")
+                listTrigger.Add("$$ LANGUAGE plpgsql;")
+                listTrigger.Add("")
 
                 ' ####  トリガーを作成する
-                listTrogger.Add("-- トリガーを作成する.")
-                listTrogger.Add("")
-                listTrogger.Add("CREATE TRIGGER " & strTrgTblName)
+                listTrigger.Add("-- トリガーを作成する.")
+                listTrigger.Add("")
+                listTrigger.Add("CREATE TRIGGER " & strTrgTblName)
                 strWork = "AFTER "
                 If listMode.Count = 0 Then
                     strWork = strWork & " " & listMode(0)
                 Else
                     strWork = strWork & " " & String.Join(" OR ", listMode) & " ON " & strTable
                 End If
-                listTrogger.Add(strWork)
-                listTrogger.Add("FOR EACH ROW EXECUTE PROCEDURE " & strTrgFncName & "();")
+                listTrigger.Add(strWork)
+                listTrigger.Add("FOR EACH ROW EXECUTE PROCEDURE " & strTrgFncName & "();")
 
             Next
 
@@ -1741,8 +1741,8 @@ Exit_Try:
             Next
             ofs.WriteLine("-- ----#----#----#----#----#----#----#----#----#----#")
             ofs.WriteLine("")
-            For j = 0 To listTrogger.Count - 1
-                ofs.WriteLine(listTrogger(j))
+            For j = 0 To listTrigger.Count - 1
+                ofs.WriteLine(listTrigger(j))
             Next
             ofs.Close()
             ofs.Dispose()
